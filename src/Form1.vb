@@ -308,7 +308,7 @@ Public Class Form1
                 If dhcp = "DHCP" Then
                     result = result & dhcp & ControlChars.Cr
                 Else
-                    result = result & "IP: " & ipaddy & ControlChars.Cr & "MASK: " & ipmask & ControlChars.Cr & "GWay: " & gway & ControlChars.Cr & "NDS: " & dns1 & "," & dns2 & ControlChars.Cr
+                    result = result & "IP: " & ipaddy & ControlChars.Cr & "MASK: " & ipmask & ControlChars.Cr & "GWay: " & gway & ControlChars.Cr & "DNS: " & dns1 & "," & dns2 & ControlChars.Cr
                 End If
                 result = result & "Domain: " & dname & ControlChars.Cr & "Wins: " & wins1 & "," & wins2 & ControlChars.Cr
                 If proxymode = "PROXY" Then
@@ -440,7 +440,7 @@ Public Class Form1
                     sw.WriteLine(hostfile.Text)
                     sw.Close()
                     ' end conf file saving
-                    itemindex = ComboBox2.FindString(config)
+                    itemindex = ComboBox2.FindStringExact(config)
                     If itemindex = -1 Then ' if there is still no location exist then add to combo.
                         ComboBox2.Items.AddRange(New Object() {config})
                     End If
