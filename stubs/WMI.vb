@@ -93,10 +93,11 @@ Public Module WMI
             If query.Groups(1).Value.ToLower = "microsoftie_lansettings" Then
                 found.Add(New MicrosoftIE_LANSettings)
             End If
-            For Each section In ReadState().Keys
-                If section.ToLower.StartsWith(query.Groups(1).Value.ToLower & ".index=") Then
-                    If Not query.Groups(2).Success OrElse ReadValue(section, query.Groups(2).Value).ToLower = query.Groups(3).Value.ToLower Then
-                        found.Add(New Win32_NetworkAdapterConfiguration(section))
+            For Each entry In ReadState()
+                If entry.Key.ToLower.StartsWith(query.Groups(1).Value.ToLower & ".index=") Then
+                    Dim value As String = ""
+                    If Not query.Groups(2).Success OrElse entry.Value.TryGetValue(query.Groups(2).Value, value) AndAlso value.ToLower = query.Groups(3).Value.ToLower Then
+                        found.Add(New Win32_NetworkAdapterConfiguration(entry.Key))
                     End If
                 End If
             Next
