@@ -376,15 +376,15 @@ Public Class Form1
         ' copied over the system hosts file on load.
         If hostfile.Text <> textconf.Text Then 'Comparing host file name vs the config file name.
             If ComboBox1.SelectedIndex <> -1 Then 'Check to see if NIC has been selected
+                Dim sw As System.IO.StreamWriter = Nothing, sw1 As System.IO.StreamWriter = Nothing
+                Dim sr As System.IO.StreamReader = Nothing
                 Try
-                    Dim sw, sw1 As System.IO.StreamWriter
                     Dim itemindex As Integer
                     ' Opening with append False overwrites an existing profile of the same name.
                     sw = New System.IO.StreamWriter(config, False)
                     sw1 = New System.IO.StreamWriter(tmp, False)
                     If System.IO.File.Exists(netconf) Then 'if config file exists
                         ' read the config file
-                        Dim sr As System.IO.StreamReader
                         Dim filehandle As Object, textstr As String
                         sr = New System.IO.StreamReader(netconf)
                         filehandle = 0
@@ -446,6 +446,10 @@ Public Class Form1
                     End If
                     MsgBox("File Saved!")
                 Catch
+                    ' Closing what is still open releases the profile file, so a later save can write it.
+                    If Not sw Is Nothing Then sw.Close()
+                    If Not sw1 Is Nothing Then sw1.Close()
+                    If Not sr Is Nothing Then sr.Close()
                     MsgBox("Cannot Create File!!!")
                     Exit Sub
                 End Try
@@ -546,6 +550,10 @@ Public Class Form1
                 Dim proxyhost, proxyport, proxystr As Object
                 If Len(objItem2.ProxyServer) > 1 Then
                     proxystr = objItem2.ProxyServer
+                    ' A server set without a port has no colon: it is all host, and the port is empty.
+                    If InStr(proxystr, ":") = 0 Then
+                        proxystr = proxystr & ":"
+                    End If
                     proxyhost = Mid(proxystr, 1, InStr(proxystr, ":") - 1)
                     proxyport = Mid(proxystr, InStr(proxystr, ":") + 1, Len(proxystr) - InStr(proxystr, ":"))
                     Proxy.Text = proxyhost

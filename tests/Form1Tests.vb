@@ -93,6 +93,10 @@ Public Class Form1Tests
         Assert.Equal(Live7, Fields(form))
         form.ComboBox1.SelectedIndex = 0
         Assert.Equal({"{3A1F6C2E-5B7D-4E8A-9C01-2D4F6B8E0A11}", "True", "192.168.10.57", "255.255.255.0", "192.168.10.1", "192.168.10.1", "", "", "", "", "True", "proxy.office.example", "8080", "<local>"}, Fields(form))
+        ' A proxy server set without a port is all host.
+        File.WriteAllText("wmistate.txt", File.ReadAllText("wmistate.txt").Replace(":8080", ""))
+        form.ComboBox1.SelectedIndex = 1
+        Assert.Equal({"proxy.office.example", ""}, {form.Proxy.Text, form.Port.Text})
     End Sub
 
     <Fact>
