@@ -44,7 +44,7 @@ Public Class Form1
         Call stcombo2()
     End Sub
 
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LoadBT.Click
+    Private Sub LoadBT_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LoadBT.Click
         If ComboBox2.SelectedIndex <> -1 Then
             Dim tconf As String
             tconf = ComboBox2.Text
@@ -277,7 +277,7 @@ Public Class Form1
     ''' Shows a profile's contents without applying it; it reads the same 16-line layout as the load
     ''' routine.
     ''' </summary>
-    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ViewBT.Click
+    Private Sub ViewBT_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ViewBT.Click
         If ComboBox2.SelectedIndex <> -1 Then
             Dim tconf As String
             Dim nic, mac, dhcp, ipaddy, ipmask, gway, dns1, dns2, dname, wins1, wins2, proxymode, proxyip, proxyport, proxyover, hostf As Object
