@@ -50,14 +50,14 @@ Public Class Form1
             tconf = ComboBox2.Text
             ' The WMI adapter methods take arrays, so each single saved IP, mask and gateway is
             ' wrapped in a one-element array.
-            Dim tmpary() As Object = {""}
-            Dim tmpgb() As Object = {""}
+            Dim ipary() As Object = {""}
+            Dim maskary() As Object = {""}
             Dim gway() As Object = {""}
             ' Cost metric passed to SetGateways for the single gateway.
-            Dim porty() As Object = {1}
+            Dim gwmetric() As Object = {1}
             If System.IO.File.Exists(tconf) Then
                 Dim sReader As System.IO.StreamReader
-                Dim mac, nic, dhcp, tmpgw As Object
+                Dim nicguid, nic, dhcp, tmpgw As Object
                 Dim DNS As Object
                 Dim tmpdns1, tmpdns2, tmpwins1, tmpwins2 As Object
                 Dim domname, hostf, proxymode, proxyip, proxyport, proxyovr As Object
@@ -68,10 +68,10 @@ Public Class Form1
                 ' NOPROXY, proxy host, proxy port, proxy override, hosts file path. A missing line
                 ' reads back as Nothing.
                 nic = sReader.ReadLine()
-                mac = sReader.ReadLine()
+                nicguid = sReader.ReadLine()
                 dhcp = sReader.ReadLine()
-                tmpary(0) = sReader.ReadLine()
-                tmpgb(0) = sReader.ReadLine()
+                ipary(0) = sReader.ReadLine()
+                maskary(0) = sReader.ReadLine()
                 tmpgw = sReader.ReadLine()
                 gway(0) = tmpgw
                 tmpdns1 = sReader.ReadLine()
@@ -99,7 +99,7 @@ Public Class Form1
                 sReader.Close()
 
                 Dim strComputer As String
-                Dim objWMIService, objItems, objItem, objReq, ar2 As Object
+                Dim objWMIService, objItems, objItem, objReq As Object
 
                 strComputer = "."
                 objWMIService = GetObject("winmgmts:{impersonationLevel=Impersonate}!\\" & strComputer & "\root\cimv2")
@@ -133,8 +133,8 @@ Public Class Form1
                             ' Only the exact strings NODHCP and DHCP change addressing; any other
                             ' value skips both blocks but proxy settings below are still written.
                             If dhcp = "NODHCP" Then
-                                ar2 = objItem.EnableStatic(tmpary, tmpgb)
-                                objItem.SetGateways(gway, porty)
+                                objItem.EnableStatic(ipary, maskary)
+                                objItem.SetGateways(gway, gwmetric)
                                 objReq.EnableDNS()
                                 objItem.SetDNSServerSearchOrder(DNS)
                                 objItem.SetDNSDomain(domname)
@@ -149,16 +149,16 @@ Public Class Form1
                                 End If
                             End If
                             If dhcp = "DHCP" Then
-                                Dim objWMIService4, ar7, objReq4, strKeyPath, strValueName As Object
+                                Dim objWMIService4, strKeyPath, strValueName As Object
                                 strComputer = "."
                                 objWMIService4 = GetObject("winmgmts:{impersonationLevel=impersonate}!\\" & strComputer & "\root\default:StdRegProv")
-                                strKeyPath = "SYSTEM\CurrentControlSet\Services\Tcpip\Parameters\Interfaces\" & mac
+                                strKeyPath = "SYSTEM\CurrentControlSet\Services\Tcpip\Parameters\Interfaces\" & nicguid
                                 strValueName = "NameServer"
 
                                 ' Removes the stored NameServer value for this interface, so a
                                 ' static DNS list from an earlier profile does not stay in place
                                 ' after the switch to DHCP.
-                                ar7 = objWMIService4.DeleteValue(-2147483646, strKeyPath, strValueName)
+                                objWMIService4.DeleteValue(-2147483646, strKeyPath, strValueName)
                                 objItem.SetDNSDomain(domname)
                                 If tmpwins1 <> "" And tmpwins2 <> "" Then
                                     objItem.SetWINSServer(tmpwins1, tmpwins2)
@@ -170,24 +170,24 @@ Public Class Form1
 
                                 ' DHCP is enabled last, after the DNS domain and WINS values are
                                 ' set on the same adapter.
-                                objReq4 = objItem.EnableDHCP()
+                                objItem.EnableDHCP()
 
                             End If
 
-                            Dim objWMIService1, ar9, strKeyPath1 As Object
+                            Dim objWMIService1, strKeyPath1 As Object
                             strComputer = "."
                             objWMIService1 = GetObject("winmgmts:{impersonationLevel=impersonate}!\\" & strComputer & "\root\default:StdRegProv")
                             strKeyPath1 = "Software\Microsoft\Windows\CurrentVersion\Internet Settings"
                             ' With NOPROXY only ProxyEnable is cleared; the saved server and
                             ' override values are left as they were.
                             If proxymode = "PROXY" Then
-                                ar9 = objWMIService1.SetDWORDValue(-2147483647, strKeyPath1, "ProxyEnable", 1)
+                                objWMIService1.SetDWORDValue(-2147483647, strKeyPath1, "ProxyEnable", 1)
                                 ' Stored as host:port, the same form
                                 ' ComboBox1_SelectedIndexChanged splits on the first colon.
-                                ar9 = objWMIService1.SetStringValue(-2147483647, strKeyPath1, "ProxyServer", proxyip & ":" & proxyport)
-                                ar9 = objWMIService1.SetStringValue(-2147483647, strKeyPath1, "ProxyOverride", proxyovr)
+                                objWMIService1.SetStringValue(-2147483647, strKeyPath1, "ProxyServer", proxyip & ":" & proxyport)
+                                objWMIService1.SetStringValue(-2147483647, strKeyPath1, "ProxyOverride", proxyovr)
                             Else
-                                ar9 = objWMIService1.SetDWORDValue(-2147483647, strKeyPath1, "ProxyEnable", 0)
+                                objWMIService1.SetDWORDValue(-2147483647, strKeyPath1, "ProxyEnable", 0)
 
                             End If
                         End If
@@ -246,9 +246,8 @@ Public Class Form1
                 ' If netconf.txt does not exist, an empty one is created from the empty temp file.
                 If System.IO.File.Exists(netconf) Then ' if config file exists
                     Dim sr As System.IO.StreamReader
-                    Dim filehandle As Object, textstr As String
+                    Dim textstr As String
                     sr = New System.IO.StreamReader(netconf)
-                    filehandle = 0
                     textstr = sr.ReadLine
                     Do While Not textstr Is Nothing
                         ' check if it is the one selected. 
@@ -280,13 +279,13 @@ Public Class Form1
     Private Sub ViewBT_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ViewBT.Click
         If ComboBox2.SelectedIndex <> -1 Then
             Dim tconf As String
-            Dim nic, mac, dhcp, ipaddy, ipmask, gway, dns1, dns2, dname, wins1, wins2, proxymode, proxyip, proxyport, proxyover, hostf As Object
+            Dim nic, nicguid, dhcp, ipaddy, ipmask, gway, dns1, dns2, dname, wins1, wins2, proxymode, proxyip, proxyport, proxyover, hostf As Object
             tconf = ComboBox2.Text
             If System.IO.File.Exists(tconf) Then
                 Dim sread As System.IO.StreamReader
                 sread = New System.IO.StreamReader(tconf)
                 nic = sread.ReadLine()
-                mac = sread.ReadLine()
+                nicguid = sread.ReadLine()
                 dhcp = sread.ReadLine()
                 ipaddy = sread.ReadLine()
                 ipmask = sread.ReadLine()
@@ -304,7 +303,7 @@ Public Class Form1
                 sread.Close()
 
                 Dim result As Object
-                result = "Setting For NIC:" & nic & ControlChars.Cr & "GUID: " & mac & ControlChars.Cr
+                result = "Setting For NIC:" & nic & ControlChars.Cr & "GUID: " & nicguid & ControlChars.Cr
                 If dhcp = "DHCP" Then
                     result = result & dhcp & ControlChars.Cr
                 Else
@@ -385,20 +384,20 @@ Public Class Form1
                     sw1 = New System.IO.StreamWriter(tmp, False)
                     If System.IO.File.Exists(netconf) Then 'if config file exists
                         ' read the config file
-                        Dim filehandle As Object, textstr As String
+                        Dim samename As Object, textstr As String
                         sr = New System.IO.StreamReader(netconf)
-                        filehandle = 0
+                        samename = 0
                         textstr = sr.ReadLine
                         Do While Not textstr Is Nothing
                             ' check if config file has same name
                             sw1.WriteLine(textstr)
                             If textstr.ToLower = textconf.Text.ToLower Then
-                                filehandle = filehandle + 1 'incrment file hand if there is same name
+                                samename = samename + 1 'count the entries with the same name
                             End If
                             textstr = sr.ReadLine
                         Loop
                         ' check if there is same name ,
-                        If filehandle = 0 Then
+                        If samename = 0 Then
                             sw1.WriteLine(textconf.Text)
                         End If
                         sr.Close()
