@@ -158,7 +158,7 @@ Public Class Form1
                                 ' Removes the stored NameServer value for this interface, so a
                                 ' static DNS list from an earlier profile does not stay in place
                                 ' after the switch to DHCP.
-                                objWMIService4.DeleteValue(-2147483646, strKeyPath, strValueName)
+                                objWMIService4.DeleteValue(RegistryHive.LocalMachine, strKeyPath, strValueName)
                                 objItem.SetDNSDomain(domname)
                                 If tmpwins1 <> "" And tmpwins2 <> "" Then
                                     objItem.SetWINSServer(tmpwins1, tmpwins2)
@@ -181,13 +181,13 @@ Public Class Form1
                             ' With NOPROXY only ProxyEnable is cleared; the saved server and
                             ' override values are left as they were.
                             If proxymode = "PROXY" Then
-                                objWMIService1.SetDWORDValue(-2147483647, strKeyPath1, "ProxyEnable", 1)
+                                objWMIService1.SetDWORDValue(RegistryHive.CurrentUser, strKeyPath1, "ProxyEnable", 1)
                                 ' Stored as host:port, the same form
                                 ' ComboBox1_SelectedIndexChanged splits on the first colon.
-                                objWMIService1.SetStringValue(-2147483647, strKeyPath1, "ProxyServer", proxyip & ":" & proxyport)
-                                objWMIService1.SetStringValue(-2147483647, strKeyPath1, "ProxyOverride", proxyovr)
+                                objWMIService1.SetStringValue(RegistryHive.CurrentUser, strKeyPath1, "ProxyServer", proxyip & ":" & proxyport)
+                                objWMIService1.SetStringValue(RegistryHive.CurrentUser, strKeyPath1, "ProxyOverride", proxyovr)
                             Else
-                                objWMIService1.SetDWORDValue(-2147483647, strKeyPath1, "ProxyEnable", 0)
+                                objWMIService1.SetDWORDValue(RegistryHive.CurrentUser, strKeyPath1, "ProxyEnable", 0)
 
                             End If
                         End If
@@ -320,7 +320,7 @@ Public Class Form1
                 Else
                     result = result & "No changes to Host File"
                 End If
-                MsgBox(result, 0, "Config File Settings")
+                MsgBox(result, MsgBoxStyle.OkOnly, "Config File Settings")
                 Clearalltext()
             Else
                 MsgBox("File not Found!")
@@ -665,6 +665,6 @@ Public Class Form1
          & ControlChars.Cr & "to the customers as well that the IP Switcher is freely available." _
          & ControlChars.Cr _
          & ControlChars.Cr & "Modifications of the software and/or the redistribution of modificated or incomplete packages is prohibited."
-        MsgBox(Msg, 0, "About IP Switcher")
+        MsgBox(Msg, MsgBoxStyle.OkOnly, "About IP Switcher")
     End Sub
 End Class

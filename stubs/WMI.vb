@@ -79,7 +79,7 @@ Public Module WMI
     End Function
 
     Function HiveName(ByVal hive As Integer) As String
-        If hive = -2147483646 Then
+        If hive = RegistryHive.LocalMachine Then
             Return "HKEY_LOCAL_MACHINE"
         End If
         Return "HKEY_CURRENT_USER"
