@@ -126,7 +126,7 @@ Public Class Form1
                     For Each objItem In objItems
                         ' Both description and index must match, since two adapters can share a
                         ' description.
-                        If (objItem.description = CStr(Mid(nictext, InStr(nictext, "-") + 1, nodelength - InStr(nictext, "-"))) And CInt(objItem.index) = CInt(nodeid)) Then
+                        If (objItem.Description = Mid(nictext, InStr(nictext, "-") + 1, nodelength - InStr(nictext, "-")) And CInt(objItem.Index) = CInt(nodeid)) Then
                             ' EnableDNS is called on the class object rather than on the adapter
                             ' instance.
                             objReq = objWMIService.Get("Win32_NetworkAdapterConfiguration")
@@ -143,9 +143,9 @@ Public Class Form1
                                 If tmpwins1 <> "" And tmpwins2 <> "" Then
                                     objItem.SetWINSServer(tmpwins1, tmpwins2)
                                 ElseIf tmpwins1 <> "" Then
-                                    objItem.setwinsserver(tmpwins1, "")
+                                    objItem.SetWINSServer(tmpwins1, "")
                                 Else
-                                    objItem.setwinsserver("", "")
+                                    objItem.SetWINSServer("", "")
                                 End If
                             End If
                             If dhcp = "DHCP" Then
@@ -163,9 +163,9 @@ Public Class Form1
                                 If tmpwins1 <> "" And tmpwins2 <> "" Then
                                     objItem.SetWINSServer(tmpwins1, tmpwins2)
                                 ElseIf tmpwins1 <> "" Then
-                                    objItem.setwinsserver(tmpwins1, "")
+                                    objItem.SetWINSServer(tmpwins1, "")
                                 Else
-                                    objItem.setwinsserver("", "")
+                                    objItem.SetWINSServer("", "")
                                 End If
 
                                 ' DHCP is enabled last, after the DNS domain and WINS values are
@@ -481,9 +481,9 @@ Public Class Form1
             nodeid = Mid(nictext, 1, InStr(nictext, "-") - 1)
 
             For Each objItem In objItems
-                If (objItem.Description = CStr(Mid(nictext, InStr(nictext, "-") + 1, nodelength - InStr(nictext, "-"))) And CInt(objItem.index) = CInt(nodeid)) Then
+                If (objItem.Description = Mid(nictext, InStr(nictext, "-") + 1, nodelength - InStr(nictext, "-")) And CInt(objItem.Index) = CInt(nodeid)) Then
                     GUID.Text = objItem.SettingID
-                    If objItem.Dhcpenabled = True Then
+                    If objItem.DHCPEnabled = True Then
                         CheckBox1.Checked = True
                     Else
                         CheckBox1.Checked = False
@@ -589,7 +589,7 @@ Public Class Form1
             objItems = objWMIService.ExecQuery("SELECT * FROM Win32_NetworkAdapterConfiguration WHERE IPEnabled = True")
 
             For Each objItem In objItems
-                ComboBox1.Items.AddRange(New Object() {objItem.index & "-" & objItem.Description})
+                ComboBox1.Items.AddRange(New Object() {objItem.Index & "-" & objItem.Description})
             Next
         End If
     End Sub
@@ -626,7 +626,6 @@ Public Class Form1
         Textdom.Text = ""
         Textwins1.Text = ""
         Textwins2.Text = ""
-        textconf.Text = ""
         textconf.Text = ""
         proxyEN.Checked = False
         Proxy.Text = ""
