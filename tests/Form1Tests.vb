@@ -1,4 +1,4 @@
-' One test a job of shared/JOBS.md, then the checks each job rests on, through a real Form1 with the
+' One test for each thing the program does, then the checks each rests on, through a real Form1 with the
 ' WMI stand-in, in a working folder of its own. The tests of one class run one at a time.
 Public Class Form1Tests
     Implements IDisposable
